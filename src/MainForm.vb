@@ -537,9 +537,9 @@ Public Class MainForm
 
             ' Both sides are lower-cased, which makes the match case-insensitive.
             Dim sSearch As String = SearchToolStripTextBox.Text.ToLower
-            ' Clearing the search collapses every group rather than showing all rows.
+            ' Clearing the search shows all rows again.
             If String.IsNullOrWhiteSpace(Me.SearchToolStripTextBox.Text) Then
-                MainDataGridView_AllRowsVisible(False)
+                MainDataGridView_AllRowsVisible(True)
                 Return
             End If
 
@@ -935,7 +935,7 @@ Public Class MainForm
                     'add in game name to column 4
                     inGameName = String.Empty
 
-                    If Glob.InGameSettingNames.TryGetValue(ss(0), inGameName) Then
+                    If Glob.InGameSettingName.TryGetValue(ss(0), inGameName) Then
                         MainDataGridView.Rows(rowIndexCount).Cells(3).Value = inGameName
                     End If
                     'now determine if the setting is a comment or a group settings
@@ -992,18 +992,18 @@ Public Class MainForm
             'if the clicked row is a group row then cycle through the rows below it
             'up to the next group row and hide or show them
             If value.StartsWith("-[") Then
+                MainDataGridView.Rows(e.RowIndex).Cells(0).Value = value.Replace("-[", "+[")
                 For i As Integer = e.RowIndex + 1 To MainDataGridView.Rows.Count - 1
                     If MainDataGridView.Rows(i).Cells(0).Value.ToString.StartsWith("+[") OrElse MainDataGridView.Rows(i).Cells(0).Value.ToString.StartsWith("-[") Then
-                        MainDataGridView.Rows(e.RowIndex).Cells(0).Value = value.Replace("-[", "+[")
                         Exit For
                     End If
                     MainDataGridView.Rows(i).Visible = False
                 Next
 
             ElseIf value.StartsWith("+[") Then
+                MainDataGridView.Rows(e.RowIndex).Cells(0).Value = value.Replace("+[", "-[")
                 For i As Integer = e.RowIndex + 1 To MainDataGridView.Rows.Count - 1
                     If MainDataGridView.Rows(i).Cells(0).Value.ToString.StartsWith("+[") OrElse MainDataGridView.Rows(i).Cells(0).Value.ToString.StartsWith("-[") Then
-                        MainDataGridView.Rows(e.RowIndex).Cells(0).Value = value.Replace("+[", "-[")
                         Exit For
                     End If
                     MainDataGridView.Rows(i).Visible = True
@@ -1115,7 +1115,7 @@ Public Class MainForm
                 For Each cell As DataGridViewCell In row.Cells
                     If cell.Value Is Nothing Then Exit For
                     If cell.ColumnIndex = 0 Then
-                        If Glob.InGameSettingNames.TryGetValue(cell.Value.ToString, inGameName) Then
+                        If Glob.InGameSettingName.TryGetValue(cell.Value.ToString, inGameName) Then
                             MainDataGridView.Rows(row.Index).Cells(3).Value = inGameName
                         End If
                         Exit For

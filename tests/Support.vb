@@ -18,6 +18,7 @@ Friend Class TestFolders
         Glob.PathiRacingDocs = Root & "iRacing" & Glob.Sep
         Glob.ProfileIsEdited = False
         Glob.ProfileSelected = String.Empty
+        Global.iRacingConfig.My.Settings.Reset()
         CopyStubs(Glob.PathiRacingDocs)
     End Sub
 
