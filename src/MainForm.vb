@@ -7,6 +7,9 @@ Imports System.ComponentModel
 ''' </summary>
 Public Class MainForm
 
+    ' One bold font for all group rows, so loading profiles creates no font per row.
+    Private ReadOnly groupRowFont As New Font("Consolas", 9.75, FontStyle.Bold)
+
     ''' <summary>
     ''' Main form Load
     ''' </summary>
@@ -947,7 +950,7 @@ Public Class MainForm
                     rowGroupName.DefaultCellStyle.BackColor = Color.FromArgb(cellGroupColorR, cellGroupColorG, cellGroupColorB)
                     rowGroupName.DefaultCellStyle.ForeColor = Color.White
                     rowGroupName.DefaultCellStyle.Padding = New Padding(1, 0, 0, 0)
-                    rowGroupName.DefaultCellStyle.Font = New Font("Consolas", 9.75, FontStyle.Bold)
+                    rowGroupName.DefaultCellStyle.Font = groupRowFont
                     rowGroupName.ReadOnly = True
 
                     ' An empty row goes above each group row as a gap. When files are rebuilt it
@@ -1222,10 +1225,10 @@ Public Class MainForm
                 Try
 
                     Dim fi = New FileInfo(backupFile)
-                    ' Age comes from the last write time, and File.Move keeps that time. A backup
-                    ' moved out of the game folder is therefore aged from the ini file's last
-                    ' change, not from the move, so it can be deleted at the next start.
-                    If fi.LastWriteTime < DateTime.Now.AddDays(-30) Then
+                    ' Age comes from the date stamped in the name after 'iRacingConfig-backup-', as
+                    ' File.Move keeps the ini file's last write time. A name without that date is
+                    ' kept.
+                    If DateTime.ParseExact(fi.Name.Substring(21, 10), "yyyy-MM-dd", Nothing) < DateTime.Now.AddDays(-30) Then
                         fi.Delete()
                     End If
                 Catch
@@ -1244,7 +1247,7 @@ Public Class MainForm
                     ' The same 30-day rule applies to the backups that
                     ' MainDataGridView_SaveProfile leaves inside each profile folder. These are
                     ' found in all subfolders of the profiles folder.
-                    If fi.LastWriteTime < DateTime.Now.AddDays(-30) Then
+                    If DateTime.ParseExact(fi.Name.Substring(21, 10), "yyyy-MM-dd", Nothing) < DateTime.Now.AddDays(-30) Then
                         fi.Delete()
                     End If
                 Catch

@@ -254,19 +254,30 @@ Public Class ProfileTests
         Using t As New TestFolders()
             Dim race = AddProfile()
             Directory.CreateDirectory(Glob.PathAppBackups)
-            Dim old = {Glob.PathAppBackups & "iRacingConfig-backup-1-app.ini", race & "iRacingConfig-backup-1-core.ini"}
-            Dim kept = {Glob.PathAppBackups & "iRacingConfig-backup-2-app.ini", race & "iRacingConfig-backup-2-core.ini", Glob.PathAppBackups & "old.txt"}
-            For Each f In old.Concat(kept)
+            Dim stamp = "iRacingConfig-backup-" & DateTime.Now.AddDays(-31).ToString("yyyy-MM-dd-hhmm-ss")
+            Dim old = {Glob.PathAppBackups & stamp & "-app.ini", race & stamp & "-core.ini"}
+            Dim kept = Glob.PathAppBackups & "old.txt"
+            For Each f In old.Concat({kept})
                 File.WriteAllText(f, "")
             Next
-            For Each f In old.Concat({kept(2)})
-                File.SetLastWriteTime(f, DateTime.Now.AddDays(-31))
+            ' Backups made today of ini files last changed 40 days ago are kept.
+            For Each f In Directory.GetFiles(Glob.PathiRacingDocs).Concat(Directory.GetFiles(race, "*.ini")).Concat(old).Concat({kept})
+                File.SetLastWriteTime(f, DateTime.Now.AddDays(-40))
             Next
+            Dim form = t.Open()
+            form.ProfileToolStripComboBox.SelectedItem = "Race"
+            form.ProfileSaveToolStripButton.PerformClick()
+            Using d As New Dialogs("Yes", "OK")
+                form.ProfileInstallToolStripButton.PerformClick()
+            End Using
+            form.Close()
 
             t.Open()
 
             Assert.All(old, Sub(f) Assert.False(File.Exists(f)))
-            Assert.All(kept, Sub(f) Assert.True(File.Exists(f)))
+            Assert.True(File.Exists(kept))
+            Assert.Equal(4, Directory.GetFiles(Glob.PathAppBackups, "iRacingConfig-backup-*").Length)
+            Assert.Equal(4, Directory.GetFiles(race, "iRacingConfig-backup-*").Length)
         End Using
     End Sub
 
