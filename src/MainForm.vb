@@ -900,21 +900,13 @@ Public Class MainForm
     Private Sub MainDataGridView_AddINIFileValues(filePath As String)
         Try
 
-            Dim iniFileValues As New List(Of String)
-
             ' Only the file name is kept, lower-cased. It goes into each group row's column 1 as
             ' '[name]' and is read back by MainDataGridView_CreateINIFileValues.
             Dim iniFileName As String = filePath.Substring(filePath.LastIndexOf(Glob.Sep) + 1).ToLower
 
-            iniFileValues = ReadINIFileValues(filePath)
+            Dim iniFileValues As List(Of String) = ReadINIFileValues(filePath)
 
             If iniFileValues Is Nothing Then Exit Sub
-
-            Dim cellPad As New Padding(15, 0, 0, 0)
-            Dim cellGroupColorR As Integer = 100
-            Dim cellGroupColorG As Integer = 149
-            Dim cellGroupColorB As Integer = 237
-            Dim rowIndex As Integer = 1
 
             Dim ss() As String
             Dim rowIndexCount As Integer
@@ -947,7 +939,7 @@ Public Class MainForm
                 ElseIf setting.Trim.StartsWith("[") Then
 
                     Dim rowGroupName As New DataGridViewRow
-                    rowGroupName.DefaultCellStyle.BackColor = Color.FromArgb(cellGroupColorR, cellGroupColorG, cellGroupColorB)
+                    rowGroupName.DefaultCellStyle.BackColor = Color.CornflowerBlue
                     rowGroupName.DefaultCellStyle.ForeColor = Color.White
                     rowGroupName.DefaultCellStyle.Padding = New Padding(1, 0, 0, 0)
                     rowGroupName.DefaultCellStyle.Font = groupRowFont
@@ -955,10 +947,9 @@ Public Class MainForm
 
                     ' An empty row goes above each group row as a gap. When files are rebuilt it
                     ' belongs to the group above it.
-                    MainDataGridView.Rows.Add("" & vbNewLine)
+                    MainDataGridView.Rows.Add(vbNewLine)
                     rowIndexCount = MainDataGridView.Rows.Add(rowGroupName)
 
-                    MainDataGridView.Rows(rowIndexCount).Cells(0).Value = "-[" & iniFileName & " : " & setting.Trim.TrimStart("[")
                     ' '-[' marks the group as expanded. The click handler and the search swap it
                     ' with '+[' for collapsed, and MainDataGridView_CreateINIFileValues strips the
                     ' first character.
