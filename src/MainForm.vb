@@ -1074,13 +1074,7 @@ Public Class MainForm
             ' The warning only informs; the non-number value stays in the cell.
             If Double.TryParse(Glob.BeginEditValue, n) Then
                 If Not Double.TryParse(MainDataGridView.Rows(e.RowIndex).Cells(e.ColumnIndex).Value.ToString, n) Then
-                    Dim message As String = sEditInputNotNumberMessage
-                    Dim caption As String = "iRacingConfig"
-                    Dim buttons As MessageBoxButtons = MessageBoxButtons.OK
-                    Dim result As System.Windows.Forms.DialogResult
-                    ' Displays the MessageBox.
-                    result = MessageBox.Show(message, caption, buttons, MessageBoxIcon.Warning)
-
+                    MessageBox.Show(sEditInputNotNumberMessage, "iRacingConfig", MessageBoxButtons.OK, MessageBoxIcon.Warning)
                 End If
             End If
 
