@@ -343,19 +343,15 @@ Public Class MainForm
                 Exit Sub
             End If
             'create the list of ini files that will go back into iRacing dir later on after backing up all existing ini files that exist
-            Dim appiniFile As New List(Of String)
             ' Built before any file is moved, from the grid as shown, unsaved edits included. App,
             ' core and camera keys pad to 40 characters and rendererDX11 to 50.
-            appiniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameAppINI, 40)
+            Dim appiniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameAppINI, 40)
 
-            Dim rendererDX11iniFile As New List(Of String)
-            rendererDX11iniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameRendererDX11INI, 50)
+            Dim rendererDX11iniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameRendererDX11INI, 50)
 
-            Dim coreiniFile As New List(Of String)
-            coreiniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameCoreINI, 40)
+            Dim coreiniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameCoreINI, 40)
 
-            Dim camerainiFile As New List(Of String)
-            camerainiFile = MainDataGridView_CreateINIFileValues(Glob.FileNameCameraINI, 40)
+            Dim camerainiFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameCameraINI, 40)
 
             Dim backupfiles As String = String.Empty
 
@@ -767,17 +763,13 @@ Public Class MainForm
             'ensure the profile path ends with a seperator character
             profilePath = profilePath.TrimEnd(Glob.Sep) & Glob.Sep
 
-            Dim appiniFile As New List(Of String)
-            appiniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameAppINI, 40)
+            Dim appiniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameAppINI, 40)
 
-            Dim rendererDX11iniFile As New List(Of String)
-            rendererDX11iniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameRendererDX11INI, 50)
+            Dim rendererDX11iniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameRendererDX11INI, 50)
 
-            Dim coreiniFile As New List(Of String)
-            coreiniFile = MainDataGridView_CreateINIFileValues(Glob.FileNameCoreINI, 40)
+            Dim coreiniFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameCoreINI, 40)
 
-            Dim camerainiFile As New List(Of String)
-            camerainiFile = MainDataGridView_CreateINIFileValues(Glob.FileNameCameraINI, 40)
+            Dim camerainiFile As List(Of String) = MainDataGridView_CreateINIFileValues(Glob.FileNameCameraINI, 40)
 
 
             'save the current settings in the profile folder within the profile save. Backup the ini files within that folder if they exists
