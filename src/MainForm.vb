@@ -205,13 +205,13 @@ Public Class MainForm
                         ' Adding 8 skips ' - Copy(' to the first digit. For 'Race - Copy(3)': 4 +
                         ' 8 = 12 and the ')' is at 13, so '3' parses and the name becomes 'Race -
                         ' Copy(4)'.
-                        Dim iItemInLIst As Integer = sNewProfile.IndexOf(" - Copy(") + 8
-                        Dim iSepIndex As Integer = sNewProfile.IndexOf(")", iItemInLIst)
+                        Dim iCopyNumberStart As Integer = sNewProfile.IndexOf(" - Copy(") + 8
+                        Dim iSepIndex As Integer = sNewProfile.IndexOf(")", iCopyNumberStart)
                         Dim iCopyNumber As Integer
 
-                        If Int32.TryParse(sNewProfile.Substring(iItemInLIst, iSepIndex - iItemInLIst), iCopyNumber) Then
+                        If Int32.TryParse(sNewProfile.Substring(iCopyNumberStart, iSepIndex - iCopyNumberStart), iCopyNumber) Then
                             iCopyNumber += 1
-                            sNewProfile = sNewProfile.Substring(0, iItemInLIst) & iCopyNumber.ToString & ")"
+                            sNewProfile = sNewProfile.Substring(0, iCopyNumberStart) & iCopyNumber.ToString & ")"
                         Else
                             ' A non-number in the parentheses starts a new suffix, so 'A -
                             ' Copy(x)' becomes 'A - Copy(x) - Copy(1)'.
@@ -339,7 +339,7 @@ Public Class MainForm
 
             'check if the profile should be applied
             If MessageBox.Show("Do you want to apply the profile '" & ProfileToolStripComboBox.Text & "' and all its settings to iRacing now?",
-            My.Application.Info.ProductName & "", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
+            My.Application.Info.ProductName, MessageBoxButtons.YesNo, MessageBoxIcon.Question) = Windows.Forms.DialogResult.No Then
                 Exit Sub
             End If
             'create the list of ini files that will go back into iRacing dir later on after backing up all existing ini files that exist
@@ -423,7 +423,7 @@ Public Class MainForm
 
             ' The default profile is refreshed from the game folder at every start, so it is not
             ' saved here.
-            ProfileSaveToolStripButton.Enabled = If(ProfileToolStripComboBox.SelectedItem = Glob.ProfileiRacingINI, False, True)
+            ProfileSaveToolStripButton.Enabled = ProfileToolStripComboBox.SelectedItem <> Glob.ProfileiRacingINI
 
             If Directory.Exists(Glob.PathProfiles & ProfileToolStripComboBox.Text) Then
                 ProfileToolStripComboBox.ToolTipText = Glob.PathProfiles & ProfileToolStripComboBox.Text
@@ -1214,7 +1214,7 @@ Public Class MainForm
             Next
 
             'purge profile backup files
-            For Each backupFile As String In Directory.GetFiles(Glob.PathProfiles, "*" & "iRacingConfig-backup-" & "*", SearchOption.AllDirectories)
+            For Each backupFile As String In Directory.GetFiles(Glob.PathProfiles, "*iRacingConfig-backup-*", SearchOption.AllDirectories)
                 If Not backupFile.Contains("iRacingConfig-backup-") Then Continue For
 
                 'delete any old files
